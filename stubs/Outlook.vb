@@ -42,14 +42,15 @@ Public Class MAPIFolder
             Dim list As New ArrayList()
             For Each line In File.ReadAllLines(Environment.GetEnvironmentVariable("OUTLOOK_CONTACTS"))
                 Dim fields = line.Split(ControlChars.Tab)
+                Dim itemClass = CInt(fields(0))
                 Dim name = If(fields.Length > 1, fields(1), "")
-                Select Case CInt(fields(0))
+                Select Case itemClass
                     Case OlObjectClass.olContact
                         list.Add(New ContactItem With {.FullName = name, .HomeTelephoneNumber = If(fields.Length > 2, fields(2), "")})
                     Case OlObjectClass.olDistributionList
                         list.Add(New DistListItem With {.DLName = name})
                     Case Else
-                        list.Add(New OtherItem(CInt(fields(0)), name))
+                        list.Add(New OtherItem(itemClass, name))
                 End Select
             Next
             Return New Items(list)
