@@ -57,7 +57,7 @@ Public Class frm_OLTest
                 ' The class is read late-bound on the untyped item before it goes into a typed
                 ' variable, so a contact group is never assigned to a ContactItem. That avoids the
                 ' cast failure that Check_E_NOINTERFACE looks for.
-                If objitems(i).class = 40 Then
+                If objitems(i).class = Outlook.OlObjectClass.olContact Then
                     myContact = objitems(i)
                     If myContact.Class = Outlook.OlObjectClass.olContact Then
                         stUser = myContact.FullName
@@ -69,7 +69,7 @@ Public Class frm_OLTest
                         End If
                         iSearch += 1
                     End If 'If myContact.Class = Outlook.OlObjectClass.olContact Then
-                ElseIf objitems(i).class = 69 Then
+                ElseIf objitems(i).class = Outlook.OlObjectClass.olDistributionList Then
                     myDistList = objitems(i)
                     If myDistList.Class = Outlook.OlObjectClass.olDistributionList Then
                         stUser = myDistList.DLName
